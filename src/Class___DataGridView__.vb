@@ -202,16 +202,16 @@ Public Class Class共通＿DataGridView関連
                 SlaveDataGridView(eColI, eRowI).Selected = True
                 SlaveDataGridView.ContextMenuStrip = SlaveContextMenuStrip1
                 Dim Mx As Integer = Form1.Left + IiX
-                Dim My As Integer = Form1.Top + IiY + (eRowI - Michi) * SlaveDataGridView.RowTemplate.Height
-                If My < Form1.Top + IiY Then
-                    My = Form1.Top + IiY
+                Dim Myy As Integer = Form1.Top + IiY + (eRowI - Michi) * SlaveDataGridView.RowTemplate.Height
+                If Myy < Form1.Top + IiY Then
+                    Myy = Form1.Top + IiY
                     Exit Sub
                 End If
-                If My > Form1.Top + IiY + Ii2Y + SlaveDataGridView.Height Then
-                    My = Form1.Top + IiY + Ii2Y + SlaveDataGridView.Height
+                If Myy > Form1.Top + IiY + Ii2Y + SlaveDataGridView.Height Then
+                    Myy = Form1.Top + IiY + Ii2Y + SlaveDataGridView.Height
                     Exit Sub
                 End If
-                SlaveDataGridView.ContextMenuStrip.Show(Mx, My) '手動表示
+                SlaveDataGridView.ContextMenuStrip.Show(Mx, Myy) '手動表示
             End If
         Catch ex As Exception
             Err.Clear()

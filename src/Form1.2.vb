@@ -291,14 +291,14 @@ Partial Public Class Form1
         LabelMOTO.Text = "" : LabelMOTO.BackColor = Color.LightYellow   '--------- 選択ファイル
         LineShape3.Visible = False : LineShape32.Visible = False
 
-        DataGridView2.DataSource = ""
+        DataGridView2.DataSource = Nothing
         LineShape5.Visible = False : LineShape52.Visible = False
 
         ListBox2.Text = ""                                              '----------ユーザーフォルダー
         LineShape6.Visible = False : LineShape62.Visible = False
 
         Label6.Text = ""                                                '----------識別名ファイル
-        DataGridView1.DataSource = ""
+        DataGridView1.DataSource = Nothing
         LineShape2.Visible = False : LineShape22.Visible = False
 
         ToolStripProgressBar1.Visible = False

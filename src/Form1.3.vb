@@ -8,8 +8,6 @@ Imports System.Data
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    Public ClaDbSubs As Class共通＿DB                'Form1, Form2, Form3 , Form4 からデータベース関連のメソッドを呼ぶためのクラス
-    Private obj関連DataGridView As Class共通＿DataGridView関連
 
     Private WithEvents LineShape6 As Microsoft.VisualBasic.PowerPacks.LineShape
     Private WithEvents LineShape62 As Microsoft.VisualBasic.PowerPacks.LineShape
