@@ -3,7 +3,7 @@ Public Class 起動テスト
     <Fact>
     Sub 起動すると雛形からデータベースを作り初回登録を促す()
         File.Delete(Path.Combine(Dir, "CfFlKanri.mdb"))
-        Dim f As Form1 = Global.FlNmKanri.My.MyProject.Forms.Form1
+        Dim f As Form1 = Form1
         f.Show()
         Try
             Assert.True(File.Exists(Path.Combine(Dir, "CfFlKanri.mdb")))
