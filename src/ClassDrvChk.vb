@@ -315,7 +315,8 @@ Public Class ClassDrvChk
 
 			'ファイルチェック
 			If strFNM = "" Then
-				Process.Start("EXPLORER.EXE", "/n,/root,""" & strPSTH & """")
+				' 末尾の「\」が閉じの「"」をエスケープしないように外して渡す
+				Process.Start("EXPLORER.EXE", "/n,/root,""" & strPSTH.TrimEnd("\"c) & """")
 				Exit Function
 			ElseIf Not File.Exists(strPSTH & strFNM) And Not strFNM = "" Then
 				MessageBox.Show("識別名　　　　　　　　" & vbTab & "「 " & strSBM _

@@ -1094,6 +1094,7 @@ PsDRtnErr:
         If strS = "" Or Len(strS) < 3 Then
             Zansyu = ""
         Else
+            strS = Replace(Replace(strS, "\/", "\"), "/", "\")     'Mono の "/" 区切りも "\" にそろえる
             If strS.Substring(strS.Length - 1, 1) <> "\" Then strS = strS & "\"
             strKkSS = Left(strS, 2)
             If strKkSS = "\\" Then

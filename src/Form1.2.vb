@@ -625,7 +625,7 @@ Partial Public Class Form1
 
         Dim iID As Integer = SikibetuID(iy)                         '------パスID
 
-        F識別名("", iID)
+        F識別名("修正", iID)
 
     End Sub
     Private Sub ListBox2_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListBox2.DoubleClick

@@ -122,7 +122,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub 追加登録XToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 追加登録XToolStripMenuItem.Click
-        F識別名("", -1)
+        F識別名("追加", -1)
     End Sub
 
     Private Sub 再登録YToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 再登録YToolStripMenuItem.Click
@@ -194,15 +194,15 @@ Partial Public Class Form1
     End Sub
 
     Private Sub デバイス名の追加ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles デバイス名の追加ToolStripMenuItem.Click
-        F識別名("", -1)
+        F識別名("追加", -1)
     End Sub
 
     Private Sub デバイス名のToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles デバイス名のToolStripMenuItem.Click
-        F識別名("", -1)
+        F識別名("修正", -1)
     End Sub
 
     Private Sub デバイス名の削除ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles デバイス名の削除ToolStripMenuItem.Click
-        F識別名("", -1)
+        F識別名("削除", -1)
     End Sub
 
     Public Sub F識別名(ByVal sw As String, ByVal iy As Integer)

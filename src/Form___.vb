@@ -305,7 +305,7 @@ Public Class Form再登録
             Case Else
                 Gid = CInt(DataGridView2.Item(3, iy).Value)
 
-                Form1.F識別名("", Gid)
+                Form1.F識別名("修正", Gid)
                 System.Windows.Forms.Application.DoEvents()
         End Select
 

@@ -11,11 +11,42 @@ Module 共通
 
     '前のテストのデータベースを消して、雛形から作り直す（DelTblCreate まで）
     Function 新しいDB() As Class共通＿DB
+        Environment.SetEnvironmentVariable("EXPLORER_LOG", Path.Combine(Dir, "explorer.log"))
+        File.Delete(Path.Combine(Dir, "explorer.log"))
         File.Delete(Path.Combine(Dir, "CfFlKanri.mdb"))
         File.Copy(Path.Combine(Dir, "CfFlKanri_0.mdb"), Path.Combine(Dir, "CfFlKanri.mdb"))
         Dim db As New Class共通＿DB
         db.DelTblCreate()
         Return db
+    End Function
+
+    'リストから選んで閉じたのと同じ（DropDownClosed）
+    Sub 選ぶ(ByVal cb As ComboBox, ByVal i As Integer)
+        cb.SelectedIndex = i
+        cb.DroppedDown = False
+        GetType(ComboBox).GetMethod("OnDropDownClosed", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(cb, {EventArgs.Empty})
+    End Sub
+
+    'コントロールの保護された On… を呼び、利用者の操作と同じイベントを起こす
+    Sub 発生(ByVal c As Control, ByVal OnName As String, ByVal e As EventArgs)
+        Dim t As Type = c.GetType
+        Do Until t.GetMethod(OnName, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance Or Reflection.BindingFlags.DeclaredOnly) IsNot Nothing
+            t = t.BaseType
+        Loop
+        t.GetMethod(OnName, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance Or Reflection.BindingFlags.DeclaredOnly).Invoke(c, {e})
+    End Sub
+
+    'EXPLORER.EXE のスタブが受け取った引数（行ごと）
+    Function エクスプローラー() As String()
+        Dim log As String = Environment.GetEnvironmentVariable("EXPLORER_LOG")
+        For i As Integer = 1 To 100
+            If File.Exists(log) Then Exit For
+            Threading.Thread.Sleep(50)
+        Next
+        Threading.Thread.Sleep(100)
+        Dim r() As String = If(File.Exists(log), File.ReadAllLines(log), {})
+        File.Delete(log)
+        Return r
     End Function
 
     Function 値(ByVal sql As String) As String

@@ -18,12 +18,6 @@ Public Class 管理名テスト
         f.Button2.PerformClick()
     End Sub
 
-    Private Sub 選ぶ(ByVal f As Form管理名, ByVal i As Integer)
-        f.ComboBoxKNRI.SelectedIndex = i
-        f.ComboBoxKNRI.DroppedDown = False
-        GetType(ComboBox).GetMethod("OnDropDownClosed", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f.ComboBoxKNRI, {EventArgs.Empty})
-    End Sub
-
     <Fact>
     Sub 追加して空白と登録済みの名前を断る()
         Using m As New 応答
@@ -51,7 +45,7 @@ Public Class 管理名テスト
             f.Close()
             f = 開く("修正")
             Assert.Equal("00002 00002 仕事", f.ComboBoxKNRI.Items(1))
-            選ぶ(f, 1)
+            選ぶ(f.ComboBoxKNRI, 1)
             追加(f, "写真")
             追加(f, "書類")
             f.Close()
@@ -69,12 +63,12 @@ Public Class 管理名テスト
             f.Close()
             db.DbCmmSQL("Insert Into T1識別名 (識別ID, 識別名, 表示順, 管理ID) Values (1, '旅行', 1, 1)")
             f = 開く("削除")
-            選ぶ(f, 0)
+            選ぶ(f.ComboBoxKNRI, 0)
             f.Button2.PerformClick()
-            選ぶ(f, 1)
+            選ぶ(f.ComboBoxKNRI, 1)
             f.Button2.PerformClick()
             Assert.Equal("写真,仕事", 名前())
-            選ぶ(f, 1)
+            選ぶ(f.ComboBoxKNRI, 1)
             f.Button2.PerformClick()
             f.Close()
             Assert.StartsWith("削除できません|[管理名] [写真]には 識別名が 1 件", m.文(2))

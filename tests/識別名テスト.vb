@@ -1,0 +1,78 @@
+''' <summary>テスト用のフォルダと 管理名「写真」を作り、識別名を登録する手順を持つ</summary>
+Public MustInherit Class 識別名の準備
+    Protected ReadOnly db As Class共通＿DB = 新しいDB()
+    Private ReadOnly Top As String = "/tmp/flnm_test"
+
+    Sub New()
+        If Directory.Exists(Top) Then Directory.Delete(Top, True)
+        Directory.CreateDirectory(Top & "/photos/sub")
+        Directory.CreateDirectory(Top & "/docs")
+        File.WriteAllText(Top & "/photos/a.jpg", "aaaa")
+        File.WriteAllText(Top & "/photos/sub/b.jpg", "bbbbbb")
+        File.WriteAllText(Top & "/photos/.hidden", "h")
+        File.WriteAllText(Top & "/docs/c.txt", "c")
+        db.DbCmmSQL("Insert Into M管理名 (管理ID, 管理名, 表示順) Values (1, '写真', 1)")
+    End Sub
+
+    Protected Function 登録(ByVal name As String, ByVal folders As String) As Form識別名
+        Dim f As New Form識別名 With {.MnuSW2 = "追加"}
+        f.Show()
+        選ぶ(f.ComboBoxMOTO, 0)
+        f.TextBoxSKBT.Text = name
+        f.TextBoxFL.Text = folders
+        f.Button2.PerformClick()
+        Return f
+    End Function
+End Class
+
+Public Class 識別名テスト
+    Inherits 識別名の準備
+
+    <Fact>
+    Sub 追加するとフォルダを走査して登録する()
+        Using m As New 応答
+            登録("旅行", "\\tmp\flnm_test\photos" & vbCrLf & "\\tmp\flnm_test\docs").Close()
+            Assert.Equal({"追加完了|[識別名] [旅行]を　追加しました。"}, m.文)
+        End Using
+        Assert.Equal("3", 値("Select COUNT(*) From T4ファイル名"))
+        Assert.Equal("3", 値("Select COUNT(*) From T2パス Where 識別ID = 1"))
+        Assert.Equal("3", 値("Select COUNT(*) From T3フォルダ Where ボリュームシリアル番号 = 'Network'"))
+        Assert.Equal("0", 値("Select COUNT(*) From T2パス Where フォルダID = 0"))
+        Assert.Equal("2", 値("Select COUNT(*) From T6ドライブ"))
+        Assert.Equal("6", 値("Select サイズ From T4ファイル名 Where ファイル名 = 'b.jpg'"))
+        Assert.Equal("3", 値("Select COUNT(*) From T4ファイル名 Where 先頭64KB <> ''"))
+    End Sub
+End Class
+
+Public Class 主画面テスト
+    Inherits 識別名の準備
+
+    <Fact>
+    Sub 管理名を選ぶと識別名とフォルダとファイルを表示しフォルダを開く()
+        Using m As New 応答
+            登録("旅行", "\\tmp\flnm_test\photos" & vbCrLf & "\\tmp\flnm_test\docs").Close()
+        End Using
+        Dim f As Form1 = Form1
+        f.Show()
+        Try
+            選ぶ(f.ComboBoxMOTO, 0)
+            Assert.Equal("写真", f.LabelMOTO.Text)
+            Assert.Equal("旅行", f.DataGridView2(0, 0).Value)
+            Assert.Equal({"a.jpg", "b.jpg", "c.txt"}, f.DataGridView1.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(1).Value)))
+            Assert.StartsWith("全 3 件", f.Label6.Text)
+            f.DataGridView2.CurrentCell = f.DataGridView2(0, 0)
+            発生(f.DataGridView2, "OnCellClick", New DataGridViewCellEventArgs(0, 0))
+            Assert.Equal(3, f.ListBox2.Items.Count)
+            Assert.Equal("Network     \\tmp\flnm_test\photos\", f.ListBox2.Items(0))
+            f.ListBox2.SelectedIndex = 0
+            発生(f.ListBox2, "OnDoubleClick", EventArgs.Empty)
+            'Mono は引用符の中の「\\」を「\」にして渡す（MONO_IOMAP では同じ /tmp/flnm_test/photos）
+            Assert.Equal({"/n,/root,\tmp\flnm_test\photos"}, エクスプローラー())
+            f.DataGridView1.CurrentCell = f.DataGridView1(1, 1)
+            発生(f.DataGridView1, "OnCellDoubleClick", New DataGridViewCellEventArgs(1, 1))
+            Assert.Equal({"/n,/select,\tmp\flnm_test\photos\sub\b.jpg"}, エクスプローラー())
+        Finally
+            f.Close()
+        End Try
+    End Sub
+End Class
