@@ -62,6 +62,9 @@ Class 応答
     Public ReadOnly 文 As New List(Of String)
     Private ReadOnly 答え As Queue(Of DialogResult)
     Private WithEvents T As New Timer With {.Interval = 50}
+    ''' <summary>この型名のフォームが表示されたら、記録して閉じる（モーダルの画面を抜けるため）</summary>
+    Public 閉じる画面 As String = ""
+    Public 閉じた画面 As Form
 
     Sub New(ParamArray a() As DialogResult)
         答え = New Queue(Of DialogResult)(a)
@@ -74,6 +77,9 @@ Class 応答
                 Dim fi = f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                 文.Add(f.Text & "|" & CStr(fi.GetValue(f)))
                 f.DialogResult = If(答え.Count > 0, 答え.Dequeue, DialogResult.OK)
+            ElseIf f.GetType.Name = 閉じる画面 AndAlso f.Visible AndAlso f IsNot 閉じた画面 Then
+                閉じた画面 = f
+                f.Close()
             End If
         Next
     End Sub

@@ -1,7 +1,7 @@
 ''' <summary>テスト用のフォルダと 管理名「写真」を作り、識別名を登録する手順を持つ</summary>
 Public MustInherit Class 識別名の準備
     Protected ReadOnly db As Class共通＿DB = 新しいDB()
-    Private ReadOnly Top As String = "/tmp/flnm_test"
+    Protected ReadOnly Top As String = "/tmp/flnm_test"
 
     Sub New()
         If Directory.Exists(Top) Then Directory.Delete(Top, True)
@@ -27,6 +27,100 @@ End Class
 
 Public Class 識別名テスト
     Inherits 識別名の準備
+
+    Private Function 開く(ByVal sw As String, ByVal id As Integer) As Form識別名
+        Dim f As New Form識別名 With {.MnuSW2 = sw, .Skbt2ID = id}
+        f.Show()
+        Return f
+    End Function
+
+    <Fact>
+    Sub 追加を断る_管理名なし_空白_登録済み_無いフォルダ()
+        Using m As New 応答
+            登録("旅行", "\\tmp\flnm_test\docs").Close()
+            Dim f As New Form識別名 With {.MnuSW2 = "追加"}
+            f.Show()
+            f.TextBoxSKBT.Text = "x"
+            f.Button2.PerformClick()
+            f.Close()
+            登録(" ", "\\tmp\flnm_test\docs").Close()
+            登録("旅行", "\\tmp\flnm_test\docs").Close()
+            登録("山", "\\tmp\flnm_test\nai").Close()
+            Assert.Equal("管理名が選択されていません。|管理名を選択して下さい。", m.文(1))
+            Assert.Equal("識別名に空白は登録できません。|識別名が空白です。", m.文(2))
+            Assert.Equal("登録済|[識別名] [旅行]は、登録済みです。", m.文(3))
+            Assert.Equal("[フォルダ指定]|\\tmp\flnm_test\nai\" & vbCr & vbCr & "（フォルダ）が存在しません 確認して下さい。", m.文(4))
+        End Using
+        Assert.Equal("1", 値("Select COUNT(*) From T1識別名"))
+    End Sub
+
+    <Fact>
+    Sub 修正で名前とフォルダを変えると走査し直す()
+        Directory.CreateDirectory(Top & "/more")
+        File.WriteAllText(Top & "/more/d.txt", "dd")
+        Using m As New 応答
+            登録("旅行", "\\tmp\flnm_test\photos" & vbCrLf & "\\tmp\flnm_test\docs").Close()
+            Dim f As Form識別名 = 開く("修正", 1)
+            Assert.Equal("旅行", f.TextBoxSKBT.Text)
+            f.TextBoxSKBT.Text = "旅行2"
+            f.TextBoxFL.Text = "\\tmp\flnm_test\photos" & vbCrLf & "\\tmp\flnm_test\more"
+            f.Button2.PerformClick()
+            f.Close()
+            Assert.Equal("修正完了", m.文(1).Split("|"c)(0))
+        End Using
+        Assert.Equal("1", 値("Select COUNT(*) From T1識別名 Where 識別名 = '旅行2'"))
+        Assert.Equal("0", 値("Select COUNT(*) From T3フォルダ Where フォルダ = '\\tmp\flnm_test\docs\'"))
+        Assert.Equal("1", 値("Select COUNT(*) From T3フォルダ Where フォルダ = '\\tmp\flnm_test\more\'"))
+        Assert.Equal("3", 値("Select COUNT(*) From T2パス"))
+        Assert.Equal("2", 値("Select COUNT(*) From T6ドライブ"))
+    End Sub
+
+    <Theory>
+    <InlineData(DialogResult.Yes, "0")>
+    <InlineData(DialogResult.No, "3")>
+    Sub 削除は識別名とその行を消しはいならファイルの情報も消す(ByVal answer As DialogResult, ByVal t4 As String)
+        Using m As New 応答(DialogResult.OK, answer)
+            登録("旅行", "\\tmp\flnm_test\photos" & vbCrLf & "\\tmp\flnm_test\docs").Close()
+            Dim f As Form識別名 = 開く("削除", -1)
+            選ぶ(f.ComboBoxSKBT, 0)
+            f.Button2.PerformClick()
+            f.Close()
+        End Using
+        For Each t As String In {"T1識別名", "T2パス", "T3フォルダ", "T5削除", "T6ドライブ"}
+            Assert.Equal("0", 値("Select COUNT(*) From " & t))
+        Next
+        Assert.Equal(t4, 値("Select COUNT(*) From T4ファイル名"))
+    End Sub
+
+    <Fact>
+    Sub 抽出ファイル確認はデータベースに書かずに一覧する()
+        Using m As New 応答
+            m.閉じる画面 = "Form抽出確認＿ファイル名"
+            Dim f As New Form識別名 With {.MnuSW2 = "追加"}
+            f.Show()
+            f.TextBoxFL.Text = "\\tmp\flnm_test\photos"
+            f.Button2FL.PerformClick()
+            f.Close()
+            Dim k As Form抽出確認＿ファイル名 = m.閉じた画面
+            Assert.Equal("[フォルダ指定] 抽出確認", k.Text)
+            Assert.Equal("全 2 件", k.Label6.Text)
+        End Using
+        Assert.Equal("0", 値("Select COUNT(*) From T4ファイル名"))
+    End Sub
+
+    <Fact>
+    Sub フォルダのドロップは一行ずつ足す()
+        Dim f As New Form識別名 With {.MnuSW2 = "追加"}
+        f.Show()
+        Dim d As New DataObject(DataFormats.FileDrop, {"/tmp/flnm_test/photos", "/tmp/flnm_test/docs/c.txt"})
+        Dim e As New DragEventArgs(d, 0, 0, 0, DragDropEffects.Copy, DragDropEffects.None)
+        発生(f.TextBoxFL, "OnDragEnter", e)
+        Assert.Equal(DragDropEffects.Copy, e.Effect)
+        f.TextBoxFL.Text = "\\tmp\flnm_test\docs"
+        発生(f.TextBoxFL, "OnDragDrop", e)
+        f.Close()
+        Assert.Equal("\\tmp\flnm_test\docs" & vbCrLf & "/tmp/flnm_test/photos" & vbCrLf, f.TextBoxFL.Text)
+    End Sub
 
     <Fact>
     Sub 追加するとフォルダを走査して登録する()
