@@ -159,7 +159,7 @@ Partial Public Class Form1
                     If rc <= 0 Then Exit Sub
                     DataGridView2RC = rc - 1
                     SBNMshitei(DataGridView2RC)
-                    DataGridView2(0, DataGridView2RC).Selected = True
+                    DataGridView2.CurrentCell = DataGridView2(0, DataGridView2RC)
             End Select
         End If
 
@@ -170,7 +170,7 @@ Partial Public Class Form1
                     If rc + 1 >= DataGridView2.Rows.Count Then Exit Sub
                     DataGridView2RC = rc + 1
                     SBNMshitei(DataGridView2RC)
-                    DataGridView2(0, DataGridView2RC).Selected = True
+                    DataGridView2.CurrentCell = DataGridView2(0, DataGridView2RC)
             End Select
         End If
 

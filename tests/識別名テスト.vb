@@ -169,4 +169,108 @@ Public Class 主画面テスト
             f.Close()
         End Try
     End Sub
+
+    Private Function 列(ByVal f As Form1, ByVal c As Integer) As String()
+        Return f.DataGridView1.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(c).Value)).ToArray
+    End Function
+
+    Private Sub 見出し(ByVal f As Form1, ByVal c As Integer)
+        発生(f.DataGridView1, "OnColumnHeaderMouseClick", New DataGridViewCellMouseEventArgs(c, -1, 0, 0, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)))
+    End Sub
+
+    <Fact>
+    Sub 見出しで並べ替え別名を書き込み別名で並べる()
+        Using m As New 応答
+            登録("旅行", "\\tmp\flnm_test\photos" & vbCrLf & "\\tmp\flnm_test\docs").Close()
+        End Using
+        Dim f As Form1 = Form1
+        f.Show()
+        Try
+            選ぶ(f.ComboBoxMOTO, 0)
+            見出し(f, 4)
+            Assert.Equal({"c.txt", "a.jpg", "b.jpg"}, 列(f, 1))
+            見出し(f, 4)
+            Assert.Equal({"b.jpg", "a.jpg", "c.txt"}, 列(f, 1))
+            f.DataGridView1.CurrentCell = f.DataGridView1(2, 0)
+            f.DataGridView1(2, 0).Value = "z-last"
+            f.DataGridView1.CurrentCell = f.DataGridView1(2, 2)
+            f.DataGridView1(2, 2).Value = "a-first"
+            Assert.Equal("1", 値("Select COUNT(*) From T4ファイル名 Where ファイル名 = 'b.jpg' And 別名 = 'z-last'"))
+            見出し(f, 2)
+            Assert.Equal({"a.jpg", "c.txt", "b.jpg"}, 列(f, 1))
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Sub ファイルを削除して記録し削除ファイル名も表示する()
+        Using m As New 応答(DialogResult.OK, DialogResult.Yes)
+            登録("旅行", "\\tmp\flnm_test\photos" & vbCrLf & "\\tmp\flnm_test\docs").Close()
+            Dim f As Form1 = Form1
+            f.Show()
+            Try
+                選ぶ(f.ComboBoxMOTO, 0)
+                発生(f.DataGridView1, "OnCellContextMenuStripNeeded", New DataGridViewCellContextMenuStripNeededEventArgs(1, 0))
+                f.ToolStripMenuItem1.PerformClick()
+                Assert.Equal("a.jpg", Clipboard.GetText())
+                f.ToolStripMenuItem3.PerformClick()
+                Assert.False(File.Exists(Top & "/photos/a.jpg"))
+                Assert.Equal({"b.jpg", "c.txt"}, 列(f, 1))
+                f.RadioButton1.PerformClick()
+                Assert.Equal({"a.jpg", "b.jpg", "c.txt"}, 列(f, 1))
+                Assert.Equal(Drawing.Color.Red, f.DataGridView1(1, 0).Style.ForeColor)
+                Assert.Equal("削除回数   1", f.DataGridView1(9, 0).Value)
+            Finally
+                f.Close()
+            End Try
+            Assert.Equal("この ファイルを削除しますか？", m.文(1).Split("|"c)(0))
+        End Using
+        Assert.Equal("1", 値("Select 削除回数 From T5削除 Where ファイルID = 1"))
+        Assert.Equal("0", 値("Select COUNT(*) From T2パス Where ファイルID = 1"))
+    End Sub
+
+    <Fact>
+    Sub 再登録はドライブと識別名を並べダブルクリックで修正を開く()
+        Using m As New 応答
+            登録("旅行", "\\tmp\flnm_test\docs").Close()
+            m.閉じる画面 = "Form識別名"
+            Dim f As New Form再登録 With {.Opener = Form1}
+            f.Show()
+            Dim rows = f.DataGridView1.Rows.Cast(Of DataGridViewRow).ToList
+            Dim net As Integer = rows.FindIndex(Function(r) CStr(r.Cells(2).Value) = "Network")
+            Assert.True(net >= 0)
+            Assert.Matches("^[0-9A-F]{8}$", CStr(rows(0).Cells(2).Value))
+            f.DataGridView1.CurrentCell = f.DataGridView1(1, net)
+            発生(f.DataGridView1, "OnCellClick", New DataGridViewCellEventArgs(1, net))
+            Assert.Equal("旅行", f.DataGridView2(2, 0).Value)
+            発生(f.DataGridView2, "OnCellDoubleClick", New DataGridViewCellEventArgs(1, 0))
+            Dim s As Form識別名 = m.閉じた画面
+            Assert.Equal("識別名の修正", s.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Sub 上下キーで識別名を移り右キーでフォルダへ()
+        Using m As New 応答
+            登録("旅行", "\\tmp\flnm_test\photos").Close()
+            登録("書類", "\\tmp\flnm_test\docs").Close()
+        End Using
+        Dim f As Form1 = Form1
+        f.Show()
+        Try
+            選ぶ(f.ComboBoxMOTO, 0)
+            f.ActiveControl = f.DataGridView2
+            For Each k As Keys In {Keys.Down, Keys.Down, Keys.Up}
+                発生(f, "OnKeyDown", New KeyEventArgs(k))
+            Next
+            Assert.Equal("Network     \\tmp\flnm_test\photos\", f.ListBox2.Items(0))
+            発生(f, "OnKeyDown", New KeyEventArgs(Keys.Down))
+            Assert.Equal("Network     \\tmp\flnm_test\docs\", f.ListBox2.Items(0))
+            発生(f, "OnKeyDown", New KeyEventArgs(Keys.Right))
+            Assert.Same(f.ListBox2, f.ActiveControl)
+        Finally
+            f.Close()
+        End Try
+    End Sub
 End Class
