@@ -56,35 +56,47 @@ End Module
 
 ''' <summary>
 ''' テスト中に開いたメッセージボックスを記録し、渡された順に答えて閉じる（残りは OK）。
+''' 応答の無い間に開いたものも OK で閉じ、テストが止まらないようにする。
 ''' </summary>
 Class 応答
     Implements IDisposable
     Public ReadOnly 文 As New List(Of String)
     Private ReadOnly 答え As Queue(Of DialogResult)
-    Private WithEvents T As New Timer With {.Interval = 50}
     ''' <summary>この型名のフォームが表示されたら、記録して閉じる（モーダルの画面を抜けるため）</summary>
     Public 閉じる画面 As String = ""
     Public 閉じた画面 As Form
+    Private 見えた回数 As Integer          '表示中の処理が終わるまで（1 秒）待ってから閉じる
+    Private Shared 今 As 応答
+    Private Shared WithEvents T As Timer
 
     Sub New(ParamArray a() As DialogResult)
         答え = New Queue(Of DialogResult)(a)
-        T.Start()
+        今 = Me
+        If T Is Nothing Then
+            T = New Timer With {.Interval = 50}
+            T.Start()
+        End If
     End Sub
 
-    Private Sub T_Tick(sender As Object, e As EventArgs) Handles T.Tick
+    Private Shared Sub T_Tick(sender As Object, e As EventArgs) Handles T.Tick
+        Dim m As 応答 = If(今, New 応答())
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
             If f.GetType.Name = "MessageBoxForm" AndAlso f.Visible AndAlso f.DialogResult = DialogResult.None Then
                 Dim fi = f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-                文.Add(f.Text & "|" & CStr(fi.GetValue(f)))
-                f.DialogResult = If(答え.Count > 0, 答え.Dequeue, DialogResult.OK)
-            ElseIf f.GetType.Name = 閉じる画面 AndAlso f.Visible AndAlso f IsNot 閉じた画面 Then
-                閉じた画面 = f
-                f.Close()
+                m.文.Add(f.Text & "|" & CStr(fi.GetValue(f)))
+                f.DialogResult = If(m.答え.Count > 0, m.答え.Dequeue, DialogResult.OK)
+            ElseIf f.GetType.Name = m.閉じる画面 AndAlso f.Visible AndAlso f IsNot m.閉じた画面 Then
+                m.見えた回数 += 1
+                If m.見えた回数 >= 20 Then
+                    m.閉じた画面 = f
+                    f.Close()
+                End If
             End If
         Next
+        If m IsNot 今 Then 今 = Nothing
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        T.Dispose()
+        今 = Nothing
     End Sub
 End Class
