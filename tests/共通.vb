@@ -65,6 +65,8 @@ Class 応答
     ''' <summary>この型名のフォームが表示されたら、記録して閉じる（モーダルの画面を抜けるため）</summary>
     Public 閉じる画面 As String = ""
     Public 閉じた画面 As Form
+    ''' <summary>閉じる代わりに行う操作（入力してボタンを押すなど）</summary>
+    Public 操作 As Action(Of Form) = Sub(f) f.Close()
     Private 見えた回数 As Integer          '表示中の処理が終わるまで（1 秒）待ってから閉じる
     Private Shared 今 As 応答
     Private Shared WithEvents T As Timer
@@ -89,7 +91,7 @@ Class 応答
                 m.見えた回数 += 1
                 If m.見えた回数 >= 20 Then
                     m.閉じた画面 = f
-                    f.Close()
+                    m.操作(f)
                 End If
             End If
         Next
