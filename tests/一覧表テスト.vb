@@ -14,15 +14,7 @@ Public Class 一覧表テスト
         File.WriteAllText(Top & "/files/写真.jpg", "22")
         File.WriteAllText(Top & "/files/c.txt", "333")
         db.DbCmmSQL("Insert Into M管理名 (管理ID, 管理名, 表示順) Values (1, '写真', 1)")
-        Using m As New 応答
-            Dim s As New Form識別名 With {.MnuSW2 = "追加"}
-            s.Show()
-            選ぶ(s.ComboBoxMOTO, 0)
-            s.TextBoxSKBT.Text = "一覧"
-            s.TextBoxFL.Text = "\\tmp\flnm_list\files"
-            s.Button2.PerformClick()
-            s.Close()
-        End Using
+        登録("一覧", "\\tmp\flnm_list\files").Close()
         f.Show()
         選ぶ(f.ComboBoxMOTO, 0)
         Dim Retu = f.DataGridView1.Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible).OrderBy(Function(c) c.DisplayIndex).ToList
@@ -33,7 +25,7 @@ Public Class 一覧表テスト
     End Sub
 
     '一覧表の画面で出力先を入れて出力し、書かれたファイルを返す
-    Private Function 出力(ByVal sw As String, ByVal saki As String, Optional m As 応答 = Nothing) As String
+    Private Function 出力(ByVal sw As String, ByVal saki As String) As String
         Dim k As New Form一覧表 With {.Opener = f, .SW = sw, .Text = "[一覧表] " & sw}
         k.Show()
         k.ComboBox1.Text = saki

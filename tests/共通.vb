@@ -11,6 +11,7 @@ Module 共通
 
     '前のテストのデータベースを消して、雛形から作り直す（DelTblCreate まで）
     Function 新しいDB() As Class共通＿DB
+        応答.待機()
         Environment.SetEnvironmentVariable("EXPLORER_LOG", Path.Combine(Dir, "explorer.log"))
         File.Delete(Path.Combine(Dir, "explorer.log"))
         File.Delete(Path.Combine(Dir, "CfFlKanri.mdb"))
@@ -18,6 +19,17 @@ Module 共通
         Dim db As New Class共通＿DB
         db.DelTblCreate()
         Return db
+    End Function
+
+    '識別名の追加画面で、一番目の管理名の下に識別名を登録する（画面は開いたまま返す）
+    Function 登録(ByVal name As String, ByVal folders As String) As Form識別名
+        Dim f As New Form識別名 With {.MnuSW2 = "追加"}
+        f.Show()
+        選ぶ(f.ComboBoxMOTO, 0)
+        f.TextBoxSKBT.Text = name
+        f.TextBoxFL.Text = folders
+        f.Button2.PerformClick()
+        Return f
     End Function
 
     'リストから選んで閉じたのと同じ（DropDownClosed）
@@ -74,6 +86,10 @@ Class 応答
     Sub New(ParamArray a() As DialogResult)
         答え = New Queue(Of DialogResult)(a)
         今 = Me
+        待機()
+    End Sub
+
+    Shared Sub 待機()
         If T Is Nothing Then
             T = New Timer With {.Interval = 50}
             T.Start()

@@ -14,15 +14,6 @@ Public MustInherit Class 識別名の準備
         db.DbCmmSQL("Insert Into M管理名 (管理ID, 管理名, 表示順) Values (1, '写真', 1)")
     End Sub
 
-    Protected Function 登録(ByVal name As String, ByVal folders As String) As Form識別名
-        Dim f As New Form識別名 With {.MnuSW2 = "追加"}
-        f.Show()
-        選ぶ(f.ComboBoxMOTO, 0)
-        f.TextBoxSKBT.Text = name
-        f.TextBoxFL.Text = folders
-        f.Button2.PerformClick()
-        Return f
-    End Function
 End Class
 
 Public Class 識別名テスト

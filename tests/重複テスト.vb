@@ -14,19 +14,11 @@ Public Class 重複テスト
         File.WriteAllText(Top & "/x/s1.txt", "12345")
         File.WriteAllText(Top & "/y/s2.txt", "abcde")
         db.DbCmmSQL("Insert Into M管理名 (管理ID, 管理名, 表示順) Values (1, '写真', 1)")
-        Using m As New 応答
-            Dim f As New Form識別名 With {.MnuSW2 = "追加"}
-            f.Show()
-            選ぶ(f.ComboBoxMOTO, 0)
-            f.TextBoxSKBT.Text = "重複"
-            f.TextBoxFL.Text = "\\tmp\flnm_dup\x" & vbCrLf & "\\tmp\flnm_dup\y"
-            f.Button2.PerformClick()
-            f.Close()
-        End Using
+        登録("重複", "\\tmp\flnm_dup\x" & vbCrLf & "\\tmp\flnm_dup\y").Close()
     End Sub
 
-    '重複検索の画面を開いて、表示された一覧（表示されなければ Nothing）を返す
-    Private Function 開く(ByVal m As 応答, ByVal sw As String) As Form重複検索
+    '重複検索の画面を開く
+    Private Function 開く(ByVal sw As String) As Form重複検索
         Dim f As New Form重複検索 With {.KanriID = 1}
         f.Disp("[重複チェック]")
         f.SW = sw
@@ -41,7 +33,7 @@ Public Class 重複テスト
 
     <Fact>
     Sub ファイル名が同じ物を並べる()
-        Dim f As Form重複検索 = 開く(Nothing, "F")
+        Dim f As Form重複検索 = 開く("F")
         Assert.Equal({"same.txt", "same.txt"}, 名前(f))
         Assert.Equal("[重複チェック]", f.Text)
         f.Close()
@@ -50,9 +42,9 @@ Public Class 重複テスト
     <Fact>
     Sub 準備でサイズと先頭が同じ物のSHA1を算出し結果で並べ非表示を保存する()
         Using m As New 応答
-            Dim f As Form重複検索 = 開く(m, "SHA1")
+            Dim f As Form重複検索 = 開く("SHA1")
             Assert.Equal("[重複チェック]|重複しているファイルは有りません。", m.文.Last)
-            f = 開く(m, "MD5")
+            f = 開く("MD5")
             Assert.Equal("Network", f.DataGridView1(3, 0).Value)
             Assert.Equal("接続", f.DataGridView1(1, 0).Value)
             f.Button2.PerformClick()
@@ -62,14 +54,14 @@ Public Class 重複テスト
             Dim sha As String = BitConverter.ToString(Security.Cryptography.SHA1.Create().ComputeHash(Text.Encoding.ASCII.GetBytes("hello"))).Replace("-", "").ToLower
             Assert.Equal("2", 値("Select COUNT(*) From T4ファイル名 Where SHA1 = '" & sha & "'"))
             Assert.Equal("0", 値("Select COUNT(*) From T4ファイル名 Where ファイル名 = 's1.txt' And SHA1 Is Not Null"))
-            f = 開く(m, "SHA1")
+            f = 開く("SHA1")
             Assert.Equal({"p.txt", "q.txt"}, 名前(f).OrderBy(Function(x) x))
             f.DataGridView1.CurrentCell = f.DataGridView1(1, 1)
             f.DataGridView1(1, 1).Value = True
             f.Close()
             Assert.Equal("1", 値("Select COUNT(*) From T2パス Where 重複無視 = True"))
             Dim n As Integer = m.文.Count
-            開く(m, "SHA1")
+            開く("SHA1")
             Assert.Equal(n + 1, m.文.Count)
         End Using
     End Sub
