@@ -6,7 +6,7 @@ Public Class Formライセンスキー
     Inherits System.Windows.Forms.Form
 
     Friend Label1 As New Label With {.Location = New Point(12, 15), .AutoSize = True}
-    Friend TextBox1 As New TextBox With {.Location = New Point(12, 50), .Size = New Size(380, 19)}
+    Friend TextBox1 As New TextBox With {.Location = New Point(12, 52), .Size = New Size(380, 19)}
     Friend WithEvents Button2 As New Button With {.Text = "登録 (&R)", .Location = New Point(186, 84), .Size = New Size(100, 30)}
     Friend WithEvents ButtonEND As New Button With {.Text = "キャンセル (&C)", .Location = New Point(292, 84), .Size = New Size(100, 30), .DialogResult = DialogResult.Cancel}
 
@@ -19,13 +19,9 @@ Public Class Formライセンスキー
         Me.Controls.AddRange(New Control() {Label1, TextBox1, Button2, ButtonEND})
     End Sub
 
+    '試用期間の状態は RsChk が Form1.Label2 に書いたものを示す
     Private Sub Formライセンスキー_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        Dim Nokori As Long = -DateDiff(DateInterval.Day, My.Settings.kaishiBI.AddDays(16), Now())
-        If My.Settings.kaishiBI.AddDays(15) < Now() Then
-            Label1.Text = "試用期間を超えています。ライセンスキーを入力して下さい。"
-        Else
-            Label1.Text = "試用期間残り " & Nokori & " 日です。ライセンスキーを入力して下さい。"
-        End If
+        Label1.Text = Form1.Label2.Text & vbCrLf & "ライセンスキーを入力して下さい。"
         TextBox1.Text = ""
     End Sub
 

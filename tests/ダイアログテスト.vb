@@ -1,10 +1,6 @@
 Public Class ダイアログテスト
     Inherits 識別名の準備
 
-    Private Function 列(ByVal f As Form1) As String()
-        Return f.DataGridView1.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(1).Value)).ToArray
-    End Function
-
     '検索画面に語を入れて検索ボタンを押す
     Private Function 検索(ByVal m As 応答, ByVal menu As ToolStripMenuItem, ByVal go As String, ByVal daisyou As Boolean) As Form1検索
         m.閉じた画面 = Nothing
@@ -31,12 +27,12 @@ Public Class ダイアログテスト
                 Dim k As Form1検索 = 検索(m, f.ファイル名の検索XToolStripMenuItem1, "B .JPG", False)
                 Assert.Equal({".jpg", ".txt", ".mp4"}, k.ComboBox1.Items.Cast(Of String))
                 Assert.Equal("ファイル名の検索", k.Text)
-                Assert.Equal("b.jpg", 列(f)(0))
+                Assert.Equal("b.jpg", 列(f, 1)(0))
                 Assert.Equal(1, f.DataGridView1.SelectedRows.Count)
                 検索(m, f.ファイル名の検索XToolStripMenuItem1, "B.JPG", True)
                 Assert.Equal("検索結果 0件", m.文.Last.Split("|"c)(0))
                 検索(m, f.別名の検索YToolStripMenuItem1, "beach DAY", False)
-                Assert.Equal("c.txt", 列(f)(0))
+                Assert.Equal("c.txt", 列(f, 1)(0))
                 Dim n As Integer = m.文.Count
                 Dim e As New Form1検索
                 e.Show()

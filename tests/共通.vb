@@ -32,6 +32,11 @@ Module 共通
         Return f
     End Function
 
+    '主画面のファイル一覧の c 列の値（表示順）
+    Function 列(ByVal f As Form1, ByVal c As Integer) As String()
+        Return f.DataGridView1.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(c).Value)).ToArray
+    End Function
+
     'リストから選んで閉じたのと同じ（DropDownClosed）
     Sub 選ぶ(ByVal cb As ComboBox, ByVal i As Integer)
         cb.SelectedIndex = i

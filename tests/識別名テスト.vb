@@ -161,10 +161,6 @@ Public Class 主画面テスト
         End Try
     End Sub
 
-    Private Function 列(ByVal f As Form1, ByVal c As Integer) As String()
-        Return f.DataGridView1.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(c).Value)).ToArray
-    End Function
-
     Private Sub 見出し(ByVal f As Form1, ByVal c As Integer)
         発生(f.DataGridView1, "OnColumnHeaderMouseClick", New DataGridViewCellMouseEventArgs(c, -1, 0, 0, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)))
     End Sub
