@@ -521,7 +521,7 @@ entmaxEnd:
     ''' Runs any caller-supplied scalar query and returns its value as an Integer. The result is 0
     ''' for a NULL or empty value and -1 after an error. MstName is used only in the message.
     ''' </summary>
-    Public Function RcSu(ByVal StrSQL As String, ByVal MstName As String) As Integer
+    Public Function RcSu(ByVal StrSQL As String, ByVal MstName As String, ByVal ParamArray Atai() As Object) As Integer
         Dim DbCmm As OleDbCommand = Nothing    'データベースコマンド作成
         Dim Cn As OleDbConnection = Nothing    'データベースオブジェクト作成
 
@@ -532,6 +532,7 @@ entmaxEnd:
             Cn = New OleDbConnection(StrSetuzoku)
             Cn.Open()
             DbCmm = New OleDbCommand(StrSQL, Cn)
+            ParaSet(DbCmm, Atai)
             strMAX = DbCmm.ExecuteScalar.ToString
             If Trim(strMAX) = "" Then
                 RcSu = 0
@@ -548,12 +549,19 @@ RcSuEnd:
         If Cn IsNot Nothing Then Cn.Dispose()
     End Function
 
+    'SQL の ? の位置へ、順に値を渡す
+    Private Sub ParaSet(ByVal DbCmm As OleDbCommand, ByVal Atai() As Object)
+        For Each v As Object In Atai
+            DbCmm.Parameters.AddWithValue("?", v)
+        Next
+    End Sub
+
     ''' <summary>
     ''' Runs one caller-built statement in its own transaction and sets Form1.BackupSW on success.
     ''' Returns False on success and True on any failure. EdtSHA1T4 and Edt64KBT4 pass this result
     ''' on unchanged.
     ''' </summary>
-    Public Function DbCmmSQL(ByVal StrSQL As String) As Boolean
+    Public Function DbCmmSQL(ByVal StrSQL As String, ByVal ParamArray Atai() As Object) As Boolean
         Dim DbCmm As OleDbCommand = Nothing    'データベースコマンド作成
         Dim Cn As OleDbConnection = Nothing    'データベースオブジェクト作成
         DbCmmSQL = True
@@ -569,6 +577,7 @@ RcSuEnd:
                 DbCmm = New OleDbCommand(strQry, Cn)
                 DbCmm.Connection = Cn
                 DbCmm.Transaction = StrTmAsTr
+                ParaSet(DbCmm, Atai)
                 DbCmm.ExecuteNonQuery()
                 StrTmAsTr.Commit()          ' トランザクション開始が、Cn.BeginTransaction  以後を実行
                 Cn.Close()
@@ -597,7 +606,7 @@ RcSuEnd:
     ''' even if the insert then fails. Returns False on success.
     ''' </summary>
     Public Function DbCmmInSQL(ByVal StrSQL1 As String, ByVal StrSQL2 As String, ByVal StrSQL3 As String,
-                               ByRef IDNo As Integer) As Boolean
+                               ByRef IDNo As Integer, ByVal ParamArray Atai() As Object) As Boolean
         Dim DbCmm As OleDbCommand = Nothing    'データベースコマンド作成
         Dim Cn As OleDbConnection = Nothing    'データベースオブジェクト作成
         DbCmmInSQL = True
@@ -633,6 +642,7 @@ RcSuEnd:
                 DbCmm2 = New OleDbCommand(strQry, Cn)
                 DbCmm2.Connection = Cn
                 DbCmm2.Transaction = StrTmAsTr
+                ParaSet(DbCmm2, Atai)
                 DbCmm2.ExecuteNonQuery()
                 StrTmAsTr.Commit()          ' トランザクション開始が、Cn.BeginTransaction  以後を実行
                 Cn.Close()

@@ -753,7 +753,7 @@ Public Class Class共通＿DataGridView関連
             '検索結果　　既存行に　行Noを割り当てる
             For i = 0 To kazu - 1
                 r = kaburu(i)
-                UriDT.Rows(r).Item(NoRetu) = i + 1
+                CType(SlaveDataGridView.Rows(r).DataBoundItem, DataRowView).Row.Item(NoRetu) = i + 1
             Next
             Application.DoEvents()
 

@@ -184,7 +184,7 @@ Public Class Form管理名
             Case "追加"
                 If Tourokuzumi(Namae) Then Exit Sub
                 If ClaDbSubs.DbCmmInSQL("Select MAX(管理ID) From M管理名", "Insert Into M管理名 (管理ID,管理名,表示順) Values(",
-                                        ",'" + ClaDbSubs.FixForSQL(Namae) + "'," + Label3.Text + ") ", KanriID) = True Then
+                                        ",?,?) ", KanriID, Namae, CInt(Label3.Text)) = True Then
                     DbErrSw = True
                     Exit Sub
                 End If
@@ -192,7 +192,7 @@ Public Class Form管理名
             Case "修正"
                 If Namae <> Trim(KnriNM) Then
                     If Tourokuzumi(Namae) Then Exit Sub
-                    If ClaDbSubs.DbCmmSQL("Update M管理名 Set 管理名 = '" + ClaDbSubs.FixForSQL(Namae) + "' Where 管理ID = " + CStr(KanriID)) = True Then
+                    If ClaDbSubs.DbCmmSQL("Update M管理名 Set 管理名 = ? Where 管理ID = ?", Namae, KanriID) = True Then
                         DbErrSw = True
                         Exit Sub
                     End If
@@ -200,7 +200,7 @@ Public Class Form管理名
                 MessageBox.Show("[管理名] [" + KnriNM + "]を" + vbCr + vbCr + "[管理名] [" + Namae + "]へ変更しました。", "修正完了")
             Case "削除"
                 '関連付けされた識別名が有る間は削除しない（識別名の修正で削除・移動する）
-                Dim Su As Integer = ClaDbSubs.RcSu("Select COUNT(*) From T1識別名 Where 管理ID = " + CStr(KanriID), "T1識別名")
+                Dim Su As Integer = ClaDbSubs.RcSu("Select COUNT(*) From T1識別名 Where 管理ID = ?", "T1識別名", KanriID)
                 If Su = -1 Then
                     DbErrSw = True
                     Exit Sub
@@ -213,7 +213,7 @@ Public Class Form管理名
                 If MessageBox.Show("[管理名] [" + Namae + "]を　削除しますか？", "削除しますか？", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = DialogResult.No Then
                     Exit Sub
                 End If
-                If ClaDbSubs.DbCmmSQL("Delete From M管理名 Where 管理ID = " + CStr(KanriID)) = True Then
+                If ClaDbSubs.DbCmmSQL("Delete From M管理名 Where 管理ID = ?", KanriID) = True Then
                     DbErrSw = True
                     Exit Sub
                 End If
@@ -225,7 +225,7 @@ Public Class Form管理名
 
     '同じ管理名が登録済みなら知らせて True
     Private Function Tourokuzumi(ByVal Namae As String) As Boolean
-        Dim Rcsu As Integer = ClaDbSubs.RcSu("Select COUNT(*) From M管理名 Where 管理名 = '" + ClaDbSubs.FixForSQL(Namae) + "' ", "M管理名")
+        Dim Rcsu As Integer = ClaDbSubs.RcSu("Select COUNT(*) From M管理名 Where 管理名 = ?", "M管理名", Namae)
         If Rcsu = -1 Then
             DbErrSw = True
             Return True

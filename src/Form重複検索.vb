@@ -96,7 +96,7 @@ Public Class Form重複検索
     '非表示（T2パス.重複無視）を保存する
     Private Sub DataGridView1_CellValueChanged(sender As Object, e As DataGridViewCellEventArgs) Handles DataGridView1.CellValueChanged
         If SW = "SHA1" AndAlso e.ColumnIndex = 1 AndAlso e.RowIndex >= 0 Then
-            ClaDbSubs.DbCmmSQL("Update T2パス Set 重複無視 = " & CStr(CBool(DataGridView1(1, e.RowIndex).Value)) & " Where パスID = " & CStr(DataGridView1(16, e.RowIndex).Value))
+            ClaDbSubs.DbCmmSQL("Update T2パス Set 重複無視 = ? Where パスID = ?", CBool(DataGridView1(1, e.RowIndex).Value), CInt(DataGridView1(16, e.RowIndex).Value))
         End If
     End Sub
 
@@ -129,7 +129,7 @@ Public Class Form重複検索
             If CStr(r(9)) = "" AndAlso Not Mikeisan.Contains(CInt(r(12))) Then Mikeisan.Add(CInt(r(12)))
         Next
         If Mikeisan.Count > 0 Then
-            ClaDbSubs.DbCmmSQL("Update T4ファイル名 Set SHA1 = '' Where SHA1 Is Null And ファイルID In (" & String.Join(",", Mikeisan) & ")")
+            ClaDbSubs.DbCmmSQL("Update T4ファイル名 Set SHA1 = '' Where SHA1 Is Null And ファイルID In (" & String.Join(",", Mikeisan.Select(Function(x) "?")) & ")", Mikeisan.Cast(Of Object).ToArray)
         End If
     End Function
 

@@ -18,15 +18,18 @@ Public Class ダイアログテスト
     <Fact>
     Sub ファイル名と別名を検索し一致を先頭に集める()
         Using m As New 応答
+            File.WriteAllText(Top & "/docs/ab.txt", "ab")
             登録("旅行", "\\tmp\flnm_test\photos" & vbCrLf & "\\tmp\flnm_test\docs").Close()
             db.DbCmmSQL("Update T4ファイル名 Set 別名 = 'Beach day' Where ファイル名 = 'c.txt'")
             Dim f As Form1 = Form1
             f.Show()
             Try
                 選ぶ(f.ComboBoxMOTO, 0)
-                Dim k As Form1検索 = 検索(m, f.ファイル名の検索XToolStripMenuItem1, "B .JPG", False)
+                Dim k As Form1検索 = 検索(m, f.ファイル名の検索XToolStripMenuItem1, "a", False)
                 Assert.Equal({".jpg", ".txt", ".mp4"}, k.ComboBox1.Items.Cast(Of String))
                 Assert.Equal("ファイル名の検索", k.Text)
+                Assert.Equal({"a.jpg", "ab.txt"}, 列(f, 1).Take(2))
+                検索(m, f.ファイル名の検索XToolStripMenuItem1, "B .JPG", False)
                 Assert.Equal("b.jpg", 列(f, 1)(0))
                 Assert.Equal(1, f.DataGridView1.SelectedRows.Count)
                 検索(m, f.ファイル名の検索XToolStripMenuItem1, "B.JPG", True)

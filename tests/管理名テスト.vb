@@ -24,15 +24,15 @@ Public Class 管理名テスト
             Dim f As Form管理名 = 開く("追加")
             Assert.Equal("00001", f.Label7.Text)
             追加(f, "写真")
-            追加(f, "仕事")
+            追加(f, "Tom's DVD")
             追加(f, "  ")
-            追加(f, "写真")
+            追加(f, "Tom's DVD")
             f.Close()
-            Assert.Equal({"追加完了|[管理名] [写真]を　追加しました。", "追加完了|[管理名] [仕事]を　追加しました。",
-                          "管理名に空白は登録できません。|管理名が空白です。", "登録済|[管理名] [写真]は、登録済みです。"}, m.文)
+            Assert.Equal({"追加完了|[管理名] [写真]を　追加しました。", "追加完了|[管理名] [Tom's DVD]を　追加しました。",
+                          "管理名に空白は登録できません。|管理名が空白です。", "登録済|[管理名] [Tom's DVD]は、登録済みです。"}, m.文)
         End Using
-        Assert.Equal("写真,仕事", 名前())
-        Assert.Equal("2", 値("Select 表示順 From M管理名 Where 管理名 = '仕事'"))
+        Assert.Equal("写真,Tom's DVD", 名前())
+        Assert.Equal("2", 値("Select 表示順 From M管理名 Where 管理名 = 'Tom''s DVD'"))
         Assert.True(Form1.SaiGetSW)
     End Sub
 
@@ -41,17 +41,17 @@ Public Class 管理名テスト
         Using m As New 応答
             Dim f As Form管理名 = 開く("追加")
             追加(f, "写真")
-            追加(f, "仕事")
+            追加(f, "Tom's DVD")
             f.Close()
             f = 開く("修正")
-            Assert.Equal("00002 00002 仕事", f.ComboBoxKNRI.Items(1))
+            Assert.Equal("00002 00002 Tom's DVD", f.ComboBoxKNRI.Items(1))
             選ぶ(f.ComboBoxKNRI, 1)
             追加(f, "写真")
-            追加(f, "書類")
+            追加(f, "Tom's CD")
             f.Close()
             Assert.Equal("登録済|[管理名] [写真]は、登録済みです。", m.文(2))
         End Using
-        Assert.Equal("写真,書類", 名前())
+        Assert.Equal("写真,Tom's CD", 名前())
     End Sub
 
     <Fact>
@@ -59,7 +59,7 @@ Public Class 管理名テスト
         Using m As New 応答(DialogResult.OK, DialogResult.OK, DialogResult.OK, DialogResult.No, DialogResult.Yes)
             Dim f As Form管理名 = 開く("追加")
             追加(f, "写真")
-            追加(f, "仕事")
+            追加(f, "Tom's DVD")
             f.Close()
             db.DbCmmSQL("Insert Into T1識別名 (識別ID, 識別名, 表示順, 管理ID) Values (1, '旅行', 1, 1)")
             f = 開く("削除")
@@ -67,7 +67,7 @@ Public Class 管理名テスト
             f.Button2.PerformClick()
             選ぶ(f.ComboBoxKNRI, 1)
             f.Button2.PerformClick()
-            Assert.Equal("写真,仕事", 名前())
+            Assert.Equal("写真,Tom's DVD", 名前())
             選ぶ(f.ComboBoxKNRI, 1)
             f.Button2.PerformClick()
             f.Close()

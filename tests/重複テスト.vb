@@ -13,8 +13,8 @@ Public Class 重複テスト
         File.WriteAllText(Top & "/y/q.txt", "hello")
         File.WriteAllText(Top & "/x/s1.txt", "12345")
         File.WriteAllText(Top & "/y/s2.txt", "abcde")
-        db.DbCmmSQL("Insert Into M管理名 (管理ID, 管理名, 表示順) Values (1, '写真', 1)")
-        登録("重複", "\\tmp\flnm_dup\x" & vbCrLf & "\\tmp\flnm_dup\y").Close()
+        db.DbCmmSQL("Insert Into M管理名 (管理ID, 管理名, 表示順) Values (1, ?, 1)", "Tom's DVD")
+        登録("Tom's DVD", "\\tmp\flnm_dup\x" & vbCrLf & "\\tmp\flnm_dup\y").Close()
     End Sub
 
     '重複検索の画面を開く
