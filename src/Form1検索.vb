@@ -20,7 +20,7 @@ Public Class Form1検索
         Me.AcceptButton = Button2
         Me.CancelButton = ButtonEND
         Me.Controls.AddRange(New Control() {ComboBox1, TextBox1, CheckBox1, Button2, ButtonEND})
-        Dim KenFL As String = Application.StartupPath & "\ComboBoxKENSAKU.txt"
+        Dim KenFL As String = Form1.SagyuDir & "ComboBoxKENSAKU.txt"
         If IO.File.Exists(KenFL) Then
             For Each Gyou As String In IO.File.ReadAllLines(KenFL)
                 If Trim(Gyou) <> "" Then ComboBox1.Items.Add(Trim(Gyou))

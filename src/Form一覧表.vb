@@ -36,7 +36,7 @@ Public Class Form一覧表
     End Function
 
     Private Sub Form一覧表_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        Dim SytuFL As String = Application.StartupPath & "\ComboBoxSYTU_" & SW & ".txt"
+        Dim SytuFL As String = Form1.SagyuDir & "ComboBoxSYTU_" & SW & ".txt"
         If IO.File.Exists(SytuFL) Then
             For Each Gyou As String In IO.File.ReadAllLines(SytuFL)
                 If Trim(Gyou) <> "" Then ComboBox1.Items.Add(Trim(Gyou))

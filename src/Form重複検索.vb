@@ -124,10 +124,7 @@ Public Class Form重複検索
         For Each g In dt.Rows.Cast(Of DataRow).GroupBy(Function(x) CStr(x(4)) & " " & CStr(x(8)))
             If g.Count >= 2 Then Kouho.AddRange(g)
         Next
-        Dim Mikeisan As New List(Of Integer)
-        For Each r As DataRow In Kouho
-            If CStr(r(9)) = "" AndAlso Not Mikeisan.Contains(CInt(r(12))) Then Mikeisan.Add(CInt(r(12)))
-        Next
+        Dim Mikeisan = Kouho.Where(Function(r) CStr(r(9)) = "").Select(Function(r) CInt(r(12))).Distinct.ToList
         If Mikeisan.Count > 0 Then
             ClaDbSubs.DbCmmSQL("Update T4ファイル名 Set SHA1 = '' Where SHA1 Is Null And ファイルID In (" & String.Join(",", Mikeisan.Select(Function(x) "?")) & ")", Mikeisan.Cast(Of Object).ToArray)
         End If
@@ -164,7 +161,7 @@ Public Class Form重複検索
         ToolStripProgressBar1.Maximum = Math.Max(Taisyou.Count, 1)
         ToolStripProgressBar1.Value = 0
         ToolStripProgressBar1.Visible = True
-        Dim Sumi As New List(Of Integer)
+        Dim Sumi As New HashSet(Of Integer)
         For Each r As DataRow In Taisyou
             ToolStripProgressBar1.Value += 1
             ToolStripStatusLabel1.Text = "SHA1(ハッシュ値) 算出中・・・" & ToolStripProgressBar1.Value & "／" & Taisyou.Count
