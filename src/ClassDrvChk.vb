@@ -318,7 +318,7 @@ Public Class ClassDrvChk
 				' 末尾の「\」が閉じの「"」をエスケープしないように外して渡す
 				Process.Start("EXPLORER.EXE", "/n,/root,""" & strPSTH.TrimEnd("\"c) & """")
 				Exit Function
-			ElseIf Not File.Exists(strPSTH & strFNM) And Not strFNM = "" Then
+			ElseIf Not File.Exists(strPSTH.TrimEnd("\"c) & "\" & strFNM) And Not strFNM = "" Then
 				MessageBox.Show("識別名　　　　　　　　" & vbTab & "「 " & strSBM _
 							& " 」" & vbCr & "ボリュームシリアル番号" & vbTab & "「 " & strVSN _
 							& " 」" & vbCr & "フォルダ　　　　　　　" & vbTab & "「 " & strPSTH _

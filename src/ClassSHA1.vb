@@ -58,7 +58,7 @@ Public Class ClassSHA1
 
 		'ファイルのストリームを読み取り用で開く
 		Try
-			Dim fs As New System.IO.FileStream( _
+			Using fs As New System.IO.FileStream( _
 				fileName, _
 				System.IO.FileMode.Open, _
 				System.IO.FileAccess.Read)
@@ -77,7 +77,7 @@ Public Class ClassSHA1
 			strSH1 = BitConverter.ToString(bs).ToLower().Replace("-", "")
 			System.Windows.Forms.Application.DoEvents()
 
-			fs.Close()
+			End Using
 		Catch ex As System.Exception
 			Dim strResult As DialogResult _
 			 = MessageBox.Show(fileName & vbCr & " ファイルのSHA1ハッシュ値 計算時にエラーが発生しました。" & vbCr & "エラー番号 = " & CStr(Err.Number) & vbCr & "エラーメッセージ = " & Err.Description & vbCr & "処理を続行しますか？", "エラーが発生しました処理を続行しますか？" _

@@ -150,8 +150,8 @@ entmaxEnd:
             Dim StrSQL As String = "Select Count(*) From " & PsMstName
             DbCmm = New OleDbCommand(StrSQL, Cn)
             cTbC = DbCmm.ExecuteScalar
-            ' Each array gets Count(*)+1 slots, with upper bound cTbC. The extra slot keeps index
-            ' KanriSu in range for KanriIDsearch.
+            ' Each array gets Count(*)+1 slots, with upper bound cTbC. KanriIDsearch scans them all,
+            ' the spare slot included.
             ReDim KanriDmID(cTbC)
             ReDim KanriCD(cTbC)
             ReDim KanriMei(cTbC)
@@ -220,9 +220,9 @@ entmaxEnd:
 
         KanriIDsearch = ""
 
-        ' Returns "" when no entry matches. The loop includes index KanriSu, which is the spare
-        ' slot left by the Count(*)+1 sizing.
-        For i = 0 To KanriSu
+        ' Returns "" when no entry matches. The loop runs to the arrays' own upper bound, the spare
+        ' slot left by the Count(*)+1 sizing, since DbGetSqlGet also sets KanriSu.
+        For i = 0 To UBound(KanriDmID)
             If KanriDmID(i) = KanriID Then
                 KanriIDsearch = KanriMei(i)
                 Exit For
@@ -272,8 +272,7 @@ entmaxEnd:
                 DtTbl.Rows.Add(FeTblRows)
                 i = i + 1
             End While
-            ' This overwrites KanriSu, the count that KanriIDsearch scans, even though only
-            ' DbGetSqlComboBox fills the Kanri arrays.
+            ' This overwrites KanriSu, although only DbGetSqlComboBox fills the Kanri arrays.
             KanriSu = i
             idRds.Close()                'データーリーダーを閉じます。
             Cn.Close()
@@ -332,7 +331,7 @@ entmaxEnd:
             ' Set only after a successful commit.
             Form1.BackupSW = True
         Catch excpt As Exception
-            StrTmAsTr.Rollback()        ' エラーの場合、トランザクション開始以後のデータを破棄
+            If StrTmAsTr IsNot Nothing Then StrTmAsTr.Rollback()        ' エラーの場合、トランザクション開始以後のデータを破棄
             MessageBox.Show(strMstNm & " 表示順変更できませんでした。" & vbCr & vbCr & excpt.Message, "データベースでエラーが発生しました。")
             Err.Clear()
         End Try
@@ -838,6 +837,7 @@ RcSuEnd:
             End While
             ' -1 means no folder row was read, and an ID of 0 is treated the same way.
             If StrID <> 0 And StrID <> -1 Then
+                DbRdr.Close()
                 DbCmm = cn.CreateCommand
                 StrQuery = "Select 重複無視 From T2パス Where 識別ID = " & SkbtID & " And フォルダID = " & StrID & " And ファイルID = " & IDNo & " "
                 DbCmm = New OleDbCommand(StrQuery, cn)
@@ -1072,7 +1072,7 @@ RcSuEnd:
             Cn.Close()
             Form1.BackupSW = True
         Catch excpt As Exception
-            StrTmAsTr.Rollback()        ' エラーの場合、トランザクション開始以後のデータを破棄
+            If StrTmAsTr IsNot Nothing Then StrTmAsTr.Rollback()        ' エラーの場合、トランザクション開始以後のデータを破棄
             PutPassData = True
             MessageBox.Show("T2パス & T3フォルダ 登録処理できませんでした。" & vbCr & vbCr & excpt.Message, "データベースでエラーが発生しました。")
             Err.Clear()
@@ -1820,7 +1820,7 @@ PsDRtnErr:
             While dbRdr.Read
                 FeTblRows = DtTbl.NewRow()
                 FeTblRows(0) = i + 1
-                bolBiko = dbRdr.GetBoolean(13)         '  重複無視
+                bolBiko = Not IsDBNull(dbRdr.GetValue(13)) AndAlso dbRdr.GetBoolean(13)         '  重複無視 (パスの無い識別名は Null)
                 FeTblRows(1) = bolBiko
                 Dim objValue As Object = (dbRdr.GetValue(0))    ' ファイル名
                 ' Paths whose ファイルID has no T4ファイル名 row, for example after DelT4, are skipped and

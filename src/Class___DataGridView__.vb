@@ -205,10 +205,12 @@ Public Class Class共通＿DataGridView関連
                 Dim Myy As Integer = Form1.Top + IiY + (eRowI - Michi) * SlaveDataGridView.RowTemplate.Height
                 If Myy < Form1.Top + IiY Then
                     Myy = Form1.Top + IiY
+                    SlaveDataGridView.SelectionMode = DataGridViewSelectionMode.FullRowSelect
                     Exit Sub
                 End If
                 If Myy > Form1.Top + IiY + Ii2Y + SlaveDataGridView.Height Then
                     Myy = Form1.Top + IiY + Ii2Y + SlaveDataGridView.Height
+                    SlaveDataGridView.SelectionMode = DataGridViewSelectionMode.FullRowSelect
                     Exit Sub
                 End If
                 SlaveDataGridView.ContextMenuStrip.Show(Mx, Myy) '手動表示
@@ -236,7 +238,7 @@ Public Class Class共通＿DataGridView関連
     End Sub
 
     Private Sub SlaveToolStripMenuItem3_Click(sender As Object, e As EventArgs) Handles SlaveToolStripMenuItem3.Click
-        If FormSW = 0 Then Exit Sub
+        If FormSW = 0 Or FormSW > 2 Then Exit Sub
 
         SlaveDataGridView.Enabled = False
         Sakujyo1FL()
@@ -662,6 +664,7 @@ Public Class Class共通＿DataGridView関連
                 BaraN = ZanSyu
                 FName = SlaveDataGridView(0, Irow).Value
             Case Else
+                DH.Dispose()
                 Exit Sub
         End Select
         DH.Hiraku(1, FName, BolSN, BaraN, So, "")

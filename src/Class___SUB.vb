@@ -307,13 +307,13 @@ nextD:
         If DrivCdS Is Nothing Then
             GoTo NextX
         End If
-        If DrivCdS.Length = 0 Then
+        ' Stored rows are matched to paths by position, so the check is skipped when there are
+        ' more stored rows than non-blank lines.
+        If DrivCdS.Length = 0 Or DrivCdS.Length > DNO Then
             GoTo NextX
         End If
         Exist2 = False
         For I = 0 To DrivCdS.Length - 1
-            ' Stored rows are matched to paths by position, so DrivCdS must not have more entries
-            ' than there are non-blank lines.
             If Trim(DrivCdS(I)) <> Trim(DriveSerialN2(I)) Then
                 Exist2 = True
             End If

@@ -808,8 +808,8 @@ ErrTrap:
                 ' サブフォルダを抽出
 
                 GetZnSubfolders(temp_Str, BooKAKUSHI, subFolders, temp_confilm)
-                ' This is True only after the user answered No to an error.
-                If temp_confilm = True Then
+                ' temp_confilm is True only after the user answered No to an error.
+                If temp_confilm = True Or CyudanSW = True Then
                     GoTo ErrTrap
                 End If
 

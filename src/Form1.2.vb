@@ -13,8 +13,9 @@ Partial Public Class Form1
     ''' <summary>フォームの   Load   </summary>
     ''' <remarks></remarks>
     ''' ****************************************************************
+    Private mutex As System.Threading.Mutex     '多重起動防止（フォームの間 保持する）
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim mutex As System.Threading.Mutex = New System.Threading.Mutex(False, Process.GetCurrentProcess.ProcessName)
+        mutex = New System.Threading.Mutex(False, Process.GetCurrentProcess.ProcessName)
         If Not mutex.WaitOne(0, False) Then
             System.Windows.Forms.MessageBox.Show("多重起動はできません。")
             mutex.Close()
@@ -155,7 +156,7 @@ Partial Public Class Form1
         If e.KeyCode = Keys.Up Then
             Select Case Me.ActiveControl.Name
                 Case "DataGridView2"
-                    e.Handled = True : Dim rc As Integer = DataGridView2.CurrentRow.Index
+                    e.Handled = True : Dim rc As Integer = If(DataGridView2.CurrentRow Is Nothing, -1, DataGridView2.CurrentRow.Index)
                     If rc <= 0 Then Exit Sub
                     DataGridView2RC = rc - 1
                     SBNMshitei(DataGridView2RC)
@@ -166,7 +167,7 @@ Partial Public Class Form1
         If e.KeyCode = Keys.Down Then
             Select Case Me.ActiveControl.Name
                 Case "DataGridView2"
-                    e.Handled = True : Dim rc As Integer = DataGridView2.CurrentRow.Index
+                    e.Handled = True : Dim rc As Integer = If(DataGridView2.CurrentRow Is Nothing, -1, DataGridView2.CurrentRow.Index)
                     If rc + 1 >= DataGridView2.Rows.Count Then Exit Sub
                     DataGridView2RC = rc + 1
                     SBNMshitei(DataGridView2RC)
@@ -202,7 +203,7 @@ Partial Public Class Form1
 
                 Case "DataGridView2"
                     e.Handled = True
-                    Dim Itm As Integer = DataGridView2.CurrentCell.RowIndex
+                    Dim Itm As Integer = If(DataGridView2.CurrentCell Is Nothing, -1, DataGridView2.CurrentCell.RowIndex)
                     If Itm = -1 Then Exit Sub
                     Dim answer As Windows.Forms.DialogResult = _
                         MessageBox.Show(CStr(DataGridView2(0, Itm).Value) & vbCr & vbCr & _

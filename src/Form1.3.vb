@@ -167,6 +167,7 @@ Partial Public Class Form1
             .ShowDialog()
         End With
         If Form1.DbErrSw = True Then
+            Form1.Dispose()
             Exit Sub
         End If
         Form1.Dispose()
@@ -218,6 +219,7 @@ Partial Public Class Form1
         End With
 
         If Form1.DbErrSw = True Then
+            Form1.Dispose()
             Exit Sub
         End If
 

@@ -243,6 +243,7 @@ Public Class 主画面テスト
             登録("旅行", "\\tmp\flnm_test\photos").Close()
             登録("書類", "\\tmp\flnm_test\docs").Close()
         End Using
+        db.DbCmmSQL("Insert Into M管理名 (管理ID, 管理名, 表示順) Values (2, '空', 2)")
         Dim f As Form1 = Form1
         f.Show()
         Try
@@ -256,6 +257,12 @@ Public Class 主画面テスト
             Assert.Equal("Network     \\tmp\flnm_test\docs\", f.ListBox2.Items(0))
             発生(f, "OnKeyDown", New KeyEventArgs(Keys.Right))
             Assert.Same(f.ListBox2, f.ActiveControl)
+            選ぶ(f.ComboBoxMOTO, 1)
+            f.ActiveControl = f.DataGridView2
+            For Each k As Keys In {Keys.Up, Keys.Down, Keys.Enter}
+                発生(f, "OnKeyDown", New KeyEventArgs(k))
+            Next
+            Assert.Equal(0, f.DataGridView2.Rows.Count)
         Finally
             f.Close()
         End Try

@@ -33,6 +33,10 @@ Public Class 重複テスト
 
     <Fact>
     Sub ファイル名が同じ物を並べる()
+        Directory.CreateDirectory(Top & "/empty")
+        Using m As New 応答
+            登録("空", "\\tmp\flnm_dup\empty").Close()
+        End Using
         Dim f As Form重複検索 = 開く("F")
         Assert.Equal({"same.txt", "same.txt"}, 名前(f))
         Assert.Equal("[重複チェック]", f.Text)
