@@ -33,7 +33,7 @@ Public Class ClassDrvChk
 	''' The constructor keeps these four arrays the same length. BolSnSer and DoraivSer rely on
 	''' this when they match a serial to a name by index.
 	''' </summary>
-	Public DrvNｍStr() As String            'ドライブ名
+	Public DrvNmStr() As String            'ドライブ名
 	Public DrvTpStr() As String             'ドライブタイプ
 	Public DrvOkStr() As String             '接続状態
 	Public DrvSnStr() As String             'シリアル番号
@@ -50,7 +50,7 @@ Public Class ClassDrvChk
 
 		Dim DiskLtr As String
 		Dim strWk As String
-		Dim ｍoWk As ManagementObject
+		Dim moWk As ManagementObject
 
 		'===== デバイスの接続状況を確認
 		Dim Drv() As String = Nothing
@@ -94,8 +94,8 @@ Public Class ClassDrvChk
 		Dim nu4 As Integer
 		If txtLine.Length <= 1 And txtLine(0) = "" Then
 			For nu2 = 0 To nu1
-				ReDim Preserve DrvNｍStr(nu2)
-				DrvNｍStr(nu2) = Drv(nu2)
+				ReDim Preserve DrvNmStr(nu2)
+				DrvNmStr(nu2) = Drv(nu2)
 			Next
 			nu3 = nu1
 		Else
@@ -113,8 +113,8 @@ Public Class ClassDrvChk
 				' adds nothing.
 				For nu2 = 0 To nu1
 					If DiskLtr = Drv(nu2) Then
-						ReDim Preserve DrvNｍStr(nu4)
-						DrvNｍStr(nu4) = Drv(nu2)
+						ReDim Preserve DrvNmStr(nu4)
+						DrvNmStr(nu4) = Drv(nu2)
 						nu4 = nu4 + 1
 					End If
 				Next
@@ -124,7 +124,7 @@ Public Class ClassDrvChk
 		End If
 
 		' All four arrays get the same upper bound so their indexes line up.
-		ReDim Preserve DrvNｍStr(nu3)
+		ReDim Preserve DrvNmStr(nu3)
 		ReDim Preserve DrvTpStr(nu3)
 		ReDim Preserve DrvOkStr(nu3)
 		ReDim Preserve DrvSnStr(nu3)
@@ -132,14 +132,14 @@ Public Class ClassDrvChk
 		'ドライブの状態を確認
 		For i = 0 To nu3
 			' The serial "Network" is the value DoraivSer maps back to "\\".
-			If DrvNｍStr(i) = "\\" Then
+			If DrvNmStr(i) = "\\" Then
 				DrvTpStr(i) = "\\"
 				DrvOkStr(i) = "OK"
 				DrvSnStr(i) = "Network"
 			Else
 				' Type codes: DVD, HDD (fixed or RAM), "\\" (mapped network drive), USB, ANU
 				' (no root or unknown).
-				driveInfo = New DriveInfo(Left(DrvNｍStr(i), 1))
+				driveInfo = New DriveInfo(Left(DrvNmStr(i), 1))
 				strWk = ""
 				Select Case driveInfo.DriveType
 					Case DriveType.CDRom
@@ -166,15 +166,15 @@ Public Class ClassDrvChk
 				End Select
 
 				'フォルダーの存在
-				If Not Directory.Exists(DrvNｍStr(i)) Then
+				If Not Directory.Exists(DrvNmStr(i)) Then
 					DrvOkStr(i) = "NG"
 				Else
 					DrvOkStr(i) = "OK"
 
 					'ドライブ情報を取得
-					ｍoWk = New ManagementObject("Win32_LogicalDisk=""" & Left(DrvNｍStr(i), 2) & """")
-					ｍoWk.Get()
-					DrvSnStr(i) = CType(ｍoWk.Properties("VolumeSerialNumber").Value, String)
+					moWk = New ManagementObject("Win32_LogicalDisk=""" & Left(DrvNmStr(i), 2) & """")
+					moWk.Get()
+					DrvSnStr(i) = CType(moWk.Properties("VolumeSerialNumber").Value, String)
 				End If
 
 			End If
@@ -200,8 +200,8 @@ Public Class ClassDrvChk
 			Return BolSnSer
 		End If
 
-		For i = 0 To DrvNｍStr.Length - 1
-			If Left(DiskLtr, 1) & ":\" = DrvNｍStr(i).ToUpper Then
+		For i = 0 To DrvNmStr.Length - 1
+			If Left(DiskLtr, 1) & ":\" = DrvNmStr(i).ToUpper Then
 				BolSnSer = DrvSnStr(i)
 				Exit For
 			End If
@@ -225,7 +225,7 @@ Public Class ClassDrvChk
 
 		For i = 0 To DrvSnStr.Length - 1
 			If strS = DrvSnStr(i) Then
-				DoraivSer = Left(DrvNｍStr(i), 1) & ":"
+				DoraivSer = Left(DrvNmStr(i), 1) & ":"
 				Exit For
 			End If
 		Next

@@ -279,9 +279,9 @@ ErrTrap:
                               ByVal fname2() As String, ByVal Pasfnm2() As String, _
                               ByVal txtFL() As String, ByVal CarSw As Boolean, _
                               ByRef DtTbl As DataTable, _
-                              ByRef DrvNｍ() As String, ByRef DrvSn() As String) As Boolean
+                              ByRef DrvNm() As String, ByRef DrvSn() As String) As Boolean
 
-        ' Returns True when cancelled or on error, and False on success. DrvNｍ and DrvSn are
+        ' Returns True when cancelled or on error, and False on success. DrvNm and DrvSn are
         ' resized and filled from ClassDrvChk for txtFL before any file is read.
         Dim indx As Integer         ' パラメーター
         Dim indx1 As Integer        ' パラメーター
@@ -322,13 +322,13 @@ ErrTrap:
         Dim I As Integer
         Dim DrvNmIndx As Integer                  ' DRV(ドライブレター用）のインデックス
 
-        DrvNmIndx = DCHKCLA.DrvNｍStr.Length - 1        'DRV(ドライブレター用）のインデックス
-        ReDim DrvNｍ(DrvNmIndx)
+        DrvNmIndx = DCHKCLA.DrvNmStr.Length - 1        'DRV(ドライブレター用）のインデックス
+        ReDim DrvNm(DrvNmIndx)
         ReDim DrvSn(DrvNmIndx)
 
         For I = 0 To DrvNmIndx
 
-            DrvNｍ(I) = DCHKCLA.DrvNｍStr(I)
+            DrvNm(I) = DCHKCLA.DrvNmStr(I)
             DrvSn(I) = DCHKCLA.DrvSnStr(I)
 
         Next

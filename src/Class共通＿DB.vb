@@ -860,11 +860,11 @@ RcSuEnd:
     ''' <summary>
     ''' Replaces everything stored for set SbID in one transaction. Its T2パス, T3フォルダ and T6ドライブ rows
     ''' are deleted, then rebuilt from three sources: Ztxt2Fd for folders, DtTbl for file links, and
-    ''' InTxtFL with DrvNｍ and DrvSn for drives. Any failure rolls the whole transaction back, so
+    ''' InTxtFL with DrvNm and DrvSn for drives. Any failure rolls the whole transaction back, so
     ''' the old rows survive.
     ''' </summary>
     Public Function PutPassData(ByVal SbID As Integer, ByVal Ztxt2Fd As ArrayList, ByVal DtTbl As DataTable, _
-                                ByVal DrvNｍ() As String, ByVal DrvSn() As String, ByVal InTxtFL() As String) As Boolean
+                                ByVal DrvNm() As String, ByVal DrvSn() As String, ByVal InTxtFL() As String) As Boolean
         Dim DbCmm As OleDbCommand = Nothing    'データベースコマンド作成
         Dim DbCmm3 As OleDbCommand = Nothing    'データベースコマンド作成
         Dim Cn As OleDbConnection = Nothing    'データベースオブジェクト作成
@@ -941,12 +941,12 @@ RcSuEnd:
                 j = 0
                 For Each FoldNw In Ztxt2Fd
                     StrDrvID = "Network"
-                    For i = 0 To DrvNｍ.Length - 1
+                    For i = 0 To DrvNm.Length - 1
                         ' A folder is tied to a drive by its first letter, which is upper-cased on
-                        ' the folder side only. DrvNｍ entries must therefore start with an
+                        ' the folder side only. DrvNm entries must therefore start with an
                         ' upper-case letter. Folders that match no listed drive, such as UNC
                         ' paths, get the serial text "Network".
-                        If Left(FoldNw, 1).ToUpper = Left(DrvNｍ(i), 1) Then
+                        If Left(FoldNw, 1).ToUpper = Left(DrvNm(i), 1) Then
                             StrDrvID = DrvSn(i)
                             Exit For
                         End If
@@ -1042,7 +1042,7 @@ RcSuEnd:
                 Else
                     SrFldID = CInt(strID2) + 1
                 End If
-                ' Drive rows reuse FoldID and SelFold and overwrite the folder data above. DrvNｍ
+                ' Drive rows reuse FoldID and SelFold and overwrite the folder data above. DrvNm
                 ' and DrvSn are read at index k, so both need at least as many entries as InTxtFL.
                 ' 表示順 is k starting at 0, which is the order DbGetT6Drv reads back.
                 For k = 0 To InTxtFL.Length - 1
@@ -1054,7 +1054,7 @@ RcSuEnd:
                     strBoNo = FixForSQL(Trim(DrvSn(k)))     ' ボリュームシリアル番号
                     StrSelFld = FixForSQL(SelFold(k))       '  フォルダ指定
                     strQry = "Insert Into T6ドライブ (ドライブID,ドライブ記号,表示順,識別ID,ボリュームシリアル番号,フォルダ) Values( " & _
-                                FoldID(k) & ",'" & FixForSQL(DrvNｍ(k)) & "'," & k & "," & SbID & ",'" & strBoNo & "','" & StrSelFld & "' ) "
+                                FoldID(k) & ",'" & FixForSQL(DrvNm(k)) & "'," & k & "," & SbID & ",'" & strBoNo & "','" & StrSelFld & "' ) "
                     DbCmm3 = Cn.CreateCommand
                     DbCmm3 = New OleDbCommand(strQry, Cn)
                     DbCmm3.Connection = Cn

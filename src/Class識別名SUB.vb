@@ -55,8 +55,8 @@ Public Class Class識別名SUB
                 ' letter is compared, so "c:\x" matches "C:\".
                 If Trim(strT) <> "" And strT <> "\" Then
                     bl = False
-                    For i = 0 To ClaDrvChk.DrvNｍStr.Length - 1
-                        If strT & ":\" = ClaDrvChk.DrvNｍStr(i).ToUpper Then
+                    For i = 0 To ClaDrvChk.DrvNmStr.Length - 1
+                        If strT & ":\" = ClaDrvChk.DrvNmStr(i).ToUpper Then
                             If ClaDrvChk.DrvOkStr(i) = "NG" Then
                                 MessageBox.Show(txtLn & vbCr & vbCr & strT & ": ドライブの" & _
                                     "準備ができていません。", "[" & strQfile & "]", _

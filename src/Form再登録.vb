@@ -45,7 +45,7 @@ Public Class Form再登録
         For n = 0 To claDrvChk.DrvSnStr.Length - 1
             dRow1 = dTable1.NewRow
             dRow1(0) = n + 1
-            dRow1(1) = claDrvChk.DrvNｍStr(n)
+            dRow1(1) = claDrvChk.DrvNmStr(n)
             dRow1(2) = claDrvChk.DrvSnStr(n)
             dTable1.Rows.Add(dRow1)
         Next n
