@@ -643,7 +643,7 @@ Partial Public Class Form1
         Drehen(0) = ""
         Dim ObjDr As New ClassDrvChk(Drehen)            '------ドライブの選択
         Application.DoEvents()
-        strFoNM = CStr(ListBox2.SelectedItem.ToString)
+        strFoNM = ListBox2.SelectedItem.ToString
         Dim St22, FoKaiNM, FoNenNM As String, St333 As String, YMD As String = ""
         St22 = Trim(Strings.Left(strFoNM, 9))
         FoKaiNM = Trim(Strings.Right(strFoNM, Len(strFoNM) - 9))
