@@ -344,7 +344,7 @@ Public Class ClassDrvChk
 					Process.Start("EXPLORER.EXE", "/n,/select,""" & strPSTH & strFNM & """")
 				Case 2
 					' Button2 (No) is the default, so pressing Enter does not delete.
-					Dim rebäk As DialogResult _
+					Dim rtn As DialogResult _
 					  = MessageBox.Show("識別名　　　　　　　　" & vbTab & "「 " & strSBM _
 						  & " 」" & vbCr & "ボリュームシリアル番号" & vbTab & "「 " & strVSN _
 						  & " 」" & vbCr & "フォルダ　　　　　　　" & vbTab & "「 " & strPSTH _
@@ -356,15 +356,15 @@ Public Class ClassDrvChk
 					   , MessageBoxDefaultButton.Button2 _
 					   )
 
-					If (rebäk = DialogResult.Yes) Then
+					If (rtn = DialogResult.Yes) Then
 						Try
-							Dim efiler As New FileInfo(strPSTH & strFNM)
+							Dim flInfo As New FileInfo(strPSTH & strFNM)
 							' ファイルの属性を標準に変更する
-							If (efiler.Attributes And FileAttributes.ReadOnly) = FileAttributes.ReadOnly Then
-								efiler.Attributes = FileAttributes.Normal
+							If (flInfo.Attributes And FileAttributes.ReadOnly) = FileAttributes.ReadOnly Then
+								flInfo.Attributes = FileAttributes.Normal
 							End If
 							' ファイルの削除
-							efiler.Delete()
+							flInfo.Delete()
 						Catch ex As System.Exception
 							MessageBox.Show("識別名　　　　　　　　" & vbTab & "「 " & strSBM _
 										  & " 」" & vbCr & "ボリュームシリアル番号" & vbTab & "「 " & strVSN _

@@ -65,13 +65,13 @@ Public Class ClassSHA1
 			fs.Position = 0
 
 			'HashAlgorithmを作成
-			Dim md5 As New System.Security.Cryptography.SHA1CryptoServiceProvider()
+			Dim sha1 As New System.Security.Cryptography.SHA1CryptoServiceProvider()
 
 			'ハッシュ値を計算する
-			Dim bs As Byte() = md5.ComputeHash(fs)
+			Dim bs As Byte() = sha1.ComputeHash(fs)
 
 			'リソースを解放する
-			md5.Clear()
+			sha1.Clear()
 
 			'byte型配列を16進数の文字列に変換
 			strSH1 = BitConverter.ToString(bs).ToLower().Replace("-", "")

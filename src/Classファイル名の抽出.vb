@@ -618,7 +618,7 @@ ErrTrap:
         ' placed after its own subfolders. For A\B\C the list gets A\B\C, then A\B. Entries have
         ' no trailing "\". ErSTP = True tells callers to stop.
         Dim Pos As Integer
-        Dim AttirbutesR As String
+        Dim AttributesR As String
         Dim fd() As String
         Dim rtn As DialogResult
         '
@@ -644,8 +644,8 @@ ErrTrap:
 
                 ' (*1) フォルダーの属性／"Hidden" を取得
                 dir = New DirectoryInfo(temp_Str)
-                AttirbutesR = dir.Attributes.ToString
-                Pos = InStrRev(AttirbutesR, "Hidden")
+                AttributesR = dir.Attributes.ToString
+                Pos = InStrRev(AttributesR, "Hidden")
 
                 ' (*2) 隠しフォルダーか否か判定
                 If (Pos <= 0) Then   ' 隠しフォルダではない

@@ -608,9 +608,9 @@ Public Class Class共通＿DataGridView関連
 #End Region
 
     Public Sub FdrOpen(ByVal iy As Integer)
-        Dim So As String = ""
+        Dim SkbtNM As String = ""
         Dim BolSN As String = ""
-        Dim BaraN As String = ""
+        Dim FdNm As String = ""
         Dim FName As String = ""
         Dim ZanSyu As String = ""
         ' A header double-click gives row -1, which is ignored.
@@ -642,32 +642,32 @@ Public Class Class共通＿DataGridView関連
         Select Case FormSW
 
             Case 1
-                So = SlaveDataGridView(14, Irow).Value
+                SkbtNM = SlaveDataGridView(14, Irow).Value
                 BolSN = SlaveDataGridView(9, Irow).Value
-                BaraN = SlaveDataGridView(10, Irow).Value
+                FdNm = SlaveDataGridView(10, Irow).Value
                 FName = SlaveDataGridView(1, Irow).Value
             Case 2
-                So = SlaveDataGridView(15, Irow).Value
+                SkbtNM = SlaveDataGridView(15, Irow).Value
                 BolSN = SlaveDataGridView(10, Irow).Value
-                BaraN = SlaveDataGridView(11, Irow).Value
+                FdNm = SlaveDataGridView(11, Irow).Value
                 FName = SlaveDataGridView(2, Irow).Value
             Case 3
-                So = ""
+                SkbtNM = ""
                 BolSN = SlaveDataGridView(8, Irow).Value
-                BaraN = SlaveDataGridView(9, Irow).Value
+                FdNm = SlaveDataGridView(9, Irow).Value
                 FName = SlaveDataGridView(1, Irow).Value
             Case 4
-                So = ""
+                SkbtNM = ""
                 Dim sSN As String = CStr(SlaveDataGridView(3, Irow).Value)
                 BolSN = DH.BolSnSer(sSN)
                 ZanSyu = ClaDbSubs.Zansyu(sSN)
-                BaraN = ZanSyu
+                FdNm = ZanSyu
                 FName = SlaveDataGridView(0, Irow).Value
             Case Else
                 DH.Dispose()
                 Exit Sub
         End Select
-        DH.Hiraku(1, FName, BolSN, BaraN, So, "")
+        DH.Hiraku(1, FName, BolSN, FdNm, SkbtNM, "")
         If Not DH Is Nothing Then DH.Dispose()
     End Sub
 

@@ -243,7 +243,7 @@ nextD:
         DraivCdChk = False
         Dim DriveSerialN() As String = Nothing
         Dim DriveSerialN2() As String = Nothing
-        Dim Driveletter() As String = Nothing
+        Dim DrvFolder() As String = Nothing
 
         Dim ClaDrvChk As ClassDrvChk
         Dim strMSG1() As String = {""}
@@ -252,7 +252,7 @@ nextD:
         Dim Exist2 As Boolean
         Dim DrivCdS() As String = Nothing
 
-        Dim Sers() As String = Nothing
+        Dim DrvLetter() As String = Nothing
 
         Dim DNO As Integer
 
@@ -299,7 +299,7 @@ nextD:
 
         Next A
 
-        jk = ClaDbSubs.DbGetT6Drv(SkbtID, DrivCdS, Driveletter, Sers)
+        jk = ClaDbSubs.DbGetT6Drv(SkbtID, DrivCdS, DrvFolder, DrvLetter)
         If jk Then
             DraivCdChk = True
             GoTo NextX
@@ -356,9 +356,9 @@ nextD:
         For I = 0 To DrivCdS.Length - 1
             objNotExist(I) = ClaDrvChk.DoraivSer(DrivCdS(I))
 
-            ' Each new line is the DoraivSer result followed by the stored Driveletter entry.
-            NowString = NowString & objNotExist(I) & Driveletter(I) & vbCrLf
-            DriveSerialN(I) = objNotExist(I) & Driveletter(I)
+            ' Each new line is the DoraivSer result followed by the stored DrvFolder entry.
+            NowString = NowString & objNotExist(I) & DrvFolder(I) & vbCrLf
+            DriveSerialN(I) = objNotExist(I) & DrvFolder(I)
         Next
         Ans = MessageBox.Show("前回登録時の ドライブ記号と変わっています。" & _
             vbCr & vbCr & "ドライブ記号を" & vbCr _

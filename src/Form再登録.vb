@@ -123,7 +123,7 @@ Public Class Form再登録
     Private Sub Shikibetu(ByVal iy As Integer)
 
         Dim Snhenkan As String
-        Dim hummy As Boolean
+        Dim ErrFg As Boolean
         Dim dTable1 As DataTable
 
         Try
@@ -141,8 +141,8 @@ Public Class Form再登録
             Snhenkan = DataGridView1.Item(2, iy).Value.ToString
 
             dTable1 = New DataTable
-            hummy = ClaDbSubs.GetSikibetuNm(Snhenkan, dTable1)
-            Select Case hummy
+            ErrFg = ClaDbSubs.GetSikibetuNm(Snhenkan, dTable1)
+            Select Case ErrFg
                 Case True
                     Exit Sub
             End Select
