@@ -67,16 +67,16 @@ Public Class Classファイルの先頭ハッシュ
 			' for a shorter file the bytes past its end are hashed as zeros. Changing this
 			' size changes every stored value.
 			Dim bma() As Byte = New Byte(65536) {} 'バイト配列取得
-			Dim dread As Integer = fs.Read(bma, 0, bma.Length)
+			fs.Read(bma, 0, bma.Length)
 
 			'ハッシュアルゴリズムオブジェクトを生成する
-			Dim pl5 As New System.Security.Cryptography.MD5CryptoServiceProvider()
+			Dim md5 As New System.Security.Cryptography.MD5CryptoServiceProvider()
 
 			'ハッシュ値を計算する
-			Dim bpl5() As Byte = pl5.ComputeHash(bma)
+			Dim bs() As Byte = md5.ComputeHash(bma)
 			'解放
-			pl5.Clear()
-			strMD5 = BitConverter.ToString(bpl5).ToLower().Replace("-", "")
+			md5.Clear()
+			strMD5 = BitConverter.ToString(bs).ToLower().Replace("-", "")
 			System.Windows.Forms.Application.DoEvents()
 
 			End Using
