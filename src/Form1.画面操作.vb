@@ -639,18 +639,15 @@ Partial Public Class Form1
             Exit Sub
         End If
 
-        Dim Drehen(0) As String
-        Drehen(0) = ""
-        Dim ObjDr As New ClassDrvChk(Drehen)            '------ドライブの選択
+        Dim ObjDr As New ClassDrvChk({""})            '------ドライブの選択
         Application.DoEvents()
         strFoNM = ListBox2.SelectedItem.ToString
-        Dim St22, FoKaiNM, FoNenNM As String, St333 As String, YMD As String = ""
-        St22 = Trim(Strings.Left(strFoNM, 9))
-        FoKaiNM = Trim(Strings.Right(strFoNM, Len(strFoNM) - 9))
+        Dim BolSN, FdNm, SkbtNM As String
+        BolSN = Trim(Strings.Left(strFoNM, 9))
+        FdNm = Trim(Strings.Right(strFoNM, Len(strFoNM) - 9))
 
-        St333 = CStr(DataGridView2(0, DataGridView2RC).Value)
-        FoNenNM = ""
-        ObjDr.Hiraku(1, YMD, St22, FoKaiNM, St333, FoNenNM)
+        SkbtNM = CStr(DataGridView2(0, DataGridView2RC).Value)
+        ObjDr.Hiraku(1, "", BolSN, FdNm, SkbtNM, "")
 
         ObjDr.Dispose()
     End Sub
