@@ -166,11 +166,10 @@ Partial Public Class Form1
             .Opener = Me
             .ShowDialog()
         End With
+        Form1.Dispose()
         If Form1.DbErrSw = True Then
-            Form1.Dispose()
             Exit Sub
         End If
-        Form1.Dispose()
         CBf1get()
         If SaiGetSW = True Then
             CBoxSentakuMOTO()
@@ -218,12 +217,10 @@ Partial Public Class Form1
             .ShowDialog()
         End With
 
+        Form1.Dispose()
         If Form1.DbErrSw = True Then
-            Form1.Dispose()
             Exit Sub
         End If
-
-        Form1.Dispose()
 
         If SaiGetSW = True Then
             CBoxSentakuMOTO()
